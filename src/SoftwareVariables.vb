@@ -92,6 +92,7 @@ End Enum
 ''' Combine these with Or and pass them as retrievalOptions to the IKnownFolder calls.
 ''' </summary>
 Public Enum KnownFolderRetrievalOptions
+    None = 0
     Create = &H8000
     DontVerify = &H4000
     DontUnexpand = &H2000
@@ -169,6 +170,33 @@ Friend Interface IKnownFolder
     Sub GetFolderDefinition(<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.Struct)> ByRef definition As NativeKnownFolderDefinition)
 
 End Interface
+
+''' <summary>
+''' The shell's known-folder manager, slot for slot as Windows declares it.
+''' </summary>
+<Runtime.InteropServices.ComImportAttribute()> _
+<Runtime.InteropServices.GuidAttribute("8BE2D872-86AA-4d47-B776-32CCA40C7018")> _
+<Runtime.InteropServices.InterfaceTypeAttribute(Runtime.InteropServices.ComInterfaceType.InterfaceIsIUnknown)> _
+Friend Interface IKnownFolderManager
+    Sub FolderIdFromCsidl(ByVal csidl As Integer, ByRef knownFolderID As Guid)
+    Sub FolderIdToCsidl(<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStruct)> ByVal knownFolderID As Guid, ByRef csidl As Integer)
+    Sub GetFolderIds(ByRef knownFolderIdentifiers As IntPtr, ByRef count As UInteger)
+    Sub GetFolder(<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStruct)> ByVal knownFolderID As Guid, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.Interface)> ByRef knownFolder As IKnownFolder)
+    Sub GetFolderByName(<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPWStr)> ByVal canonicalName As String, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.Interface)> ByRef knownFolder As IKnownFolder)
+    Sub RegisterFolder(<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStruct)> ByVal knownFolderID As Guid, ByRef definition As NativeKnownFolderDefinition)
+    Sub UnregisterFolder(<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStruct)> ByVal knownFolderID As Guid)
+    Sub FindFolderFromPath(<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPWStr)> ByVal path As String, ByVal mode As KnownFolderFindMode, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.Interface)> ByRef knownFolder As IKnownFolder)
+    Sub FindFolderFromIDList(ByVal itemIdentifierList As IntPtr, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.Interface)> ByRef knownFolder As IKnownFolder)
+    Sub Redirect(<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStruct)> ByVal knownFolderID As Guid, ByVal hwnd As IntPtr, ByVal flags As UInteger, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPWStr)> ByVal targetPath As String, ByVal folderCount As UInteger, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPArray)> ByVal exclusion As Guid(), <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPWStr)> ByRef errorText As String)
+End Interface
+
+''' <summary>
+''' The shell's KnownFolderManager coclass; creating it gives the native IKnownFolderManager.
+''' </summary>
+<Runtime.InteropServices.ComImportAttribute()> _
+<Runtime.InteropServices.GuidAttribute("4df0c730-df9d-4ae3-9153-aa6b82e9795a")> _
+Friend Class NativeKnownFolderManager
+End Class
 
 #End Region
 
