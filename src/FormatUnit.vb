@@ -5,7 +5,7 @@ Public Class FormatUnit
 		Try
 			Dim doubleBytes As Double = Bytes
 			Dim i As Integer = 0
-			Dim suf As String() = New String() {" Bytes", " KB", " MB", " GB", "TB", "PB"}
+			Dim suf As String() = New String() {" Bytes", " KB", " MB", " GB", " TB", " PB"}
 			' Anything above 768 moves up one unit, so 800 bytes becomes 0.8 KB.
 			While doubleBytes > 768
 				doubleBytes /= 1024

@@ -14,7 +14,7 @@ Public Class HelperTests
         Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture
         Assert.Equal({"500", " Bytes"}, FormatUnit.FormatBytes(500))
         Assert.Equal({"0.8", " KB"}, FormatUnit.FormatBytes(800))
-        Assert.Equal({"1.5", " MB"}, FormatUnit.FormatBytes(1572864))
+        Assert.Equal({"1.5", " TB"}, FormatUnit.FormatBytes(1649267441664))
         ' Past the last unit the size is given in bytes.
         Assert.Equal({Long.MaxValue.ToString(), " Bytes"}, FormatUnit.FormatBytes(Long.MaxValue))
         Assert.Equal("1.5", FormatUnit.GetFormatedMB(1572864))
