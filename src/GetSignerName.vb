@@ -65,9 +65,6 @@ Public Class GetSignerName
                 Dim rgx As New Regex("CN=([^,]+)")
                 companyName = rgx.Match(companyName).Value.Replace("CN=", "")
 
-                companyName = companyName.Substring(2)
-                companyName = companyName.Substring(0, companyName.LastIndexOf(","))
-
             End If
         Catch ex As Exception
         End Try
@@ -105,7 +102,7 @@ Public Class GetSignerName
             System.Console.WriteLine(hCatInfo)
 
             Dim ci = New WinTrust.CATALOG_INFO()
-            ci.cbStruct = 0
+            ci.cbStruct = CUInt(Marshal.SizeOf(ci))
 
             WinTrust.CryptCATCatalogInfoFromContext(hCatInfo, ci, 0)
 

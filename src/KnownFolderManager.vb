@@ -74,7 +74,7 @@ Public Class KnownFolderManager
                 folderIds(i) = DirectCast(Marshal.PtrToStructure(ptr, GetType(Guid)), Guid)
                 ' The GUIDs lie back to back, so the pointer moves by Marshal.SizeOf(Guid), which
                 ' is 16 bytes, per entry.
-                ptr = CType(CType(ptr, Integer) + Marshal.SizeOf(GetType(Guid)), IntPtr)
+                ptr = IntPtr.Add(ptr, Marshal.SizeOf(GetType(Guid)))
             Next
             Return folderIds
         Finally
