@@ -45,21 +45,10 @@ Public Class ControlTests
         Assert.Equal(100, tree.Columns(1).Width.Absolute)
     End Sub
 
-    Private Class ClickableTree
-        Inherits AdvTree
-
-        Public Sub RightClickAt(ByVal x As Integer, ByVal y As Integer)
-            OnMouseClick(New MouseEventArgs(MouseButtons.Right, 1, x, y, 0))
-        End Sub
-    End Class
-
-    Private Class ClickableList
-        Inherits ListView
-
-        Public Sub RightClickAt(ByVal x As Integer, ByVal y As Integer)
-            OnMouseClick(New MouseEventArgs(MouseButtons.Right, 1, x, y, 0))
-        End Sub
-    End Class
+    Private Shared Sub RightClickAt(ByVal target As Control, ByVal x As Integer, ByVal y As Integer)
+        GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance) _
+            .Invoke(target, {New MouseEventArgs(MouseButtons.Right, 1, x, y, 0)})
+    End Sub
 
     ''' <summary>
     ''' The button whose sub items the last right-click popped up.
@@ -86,14 +75,14 @@ Public Class ControlTests
         Dim disabled As New ButtonItem With {.Name = "disabled", .Enabled = False}
         Dim hidden As New ButtonItem With {.Name = "hidden", .Visible = False}
         Dim excluded As New ButtonItem With {.Name = "excluded"}
-        Using form As New Form(), tree As New ClickableTree With {.Dock = DockStyle.Fill}
+        Using form As New Form(), tree As New AdvTree With {.Dock = DockStyle.Fill}
             tree.Nodes.Add(New Node With {.Text = "node"})
             form.Controls.Add(tree)
             Dim menu As New CreateDevContextMenu(tree, Toolbar(open, disabled, hidden, excluded), {excluded})
             menu.ContextMenuForAdvTreeNode()
-            tree.RightClickAt(5, tree.Height - 5)
+            RightClickAt(tree, 5, tree.Height - 5)
             Assert.Empty(MenuNames(menu))
-            tree.RightClickAt(5, 5)
+            RightClickAt(tree, 5, 5)
             Assert.Equal({"open"}, MenuNames(menu))
 
             Dim copy As BaseItem = MenuButton(menu).SubItems(0)
@@ -107,7 +96,7 @@ Public Class ControlTests
     Public Sub IncludeListOverridesExcludeListForListItemsAndItemPanels()
         Dim kept As New ButtonItem With {.Name = "kept"}
         Dim other As New ButtonItem With {.Name = "other"}
-        Using form As New Form(), list As New ClickableList With {.Dock = DockStyle.Fill, .View = View.Details}
+        Using form As New Form(), list As New ListView With {.Dock = DockStyle.Fill, .View = View.Details}
             list.Columns.Add("Name", 100)
             list.Items.Add("item")
             form.Controls.Add(list)
@@ -116,16 +105,16 @@ Public Class ControlTests
             Dim listMenu As New CreateDevContextMenu(list, Toolbar(kept, other), Nothing, {kept})
             listMenu.ContextMenuForListViewItem()
             Dim row As Rectangle = list.Items(0).Bounds
-            list.RightClickAt(row.X + 5, row.Y + row.Height \ 2)
+            RightClickAt(list, row.X + 5, row.Y + row.Height \ 2)
             Assert.Equal({"kept"}, MenuNames(listMenu))
 
             Dim panel As New ItemPanel()
             panel.Items.AddRange({kept, other})
-            Using tree As New ClickableTree With {.Size = New Size(100, 100)}
+            Using tree As New AdvTree With {.Size = New Size(100, 100)}
                 tree.Nodes.Add(New Node With {.Text = "node"})
                 Dim panelMenu As New CreateDevContextMenu(tree, panel, {kept, other}, {kept})
                 panelMenu.ContextMenuFromItemPanelForAdvTreeNode()
-                tree.RightClickAt(5, 5)
+                RightClickAt(tree, 5, 5)
                 Assert.Equal({"kept"}, MenuNames(panelMenu))
             End Using
         End Using
