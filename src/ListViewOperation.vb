@@ -19,7 +19,7 @@ Public Class ListViewOperation
                         p += 1
                         If p >= .Items.Count Then p = 0
                         If ListViewName.View = View.Details Then
-                            For n As Integer = 0 To .Columns.Count - 1
+                            For n As Integer = 0 To Math.Min(.Columns.Count, .Items(p).SubItems.Count) - 1
                                 If .Items(p).SubItems(n).Text.ToLower.Contains(FoundText.ToLower) = False Then _
                                     Continue For
                                 .Focus()

@@ -162,5 +162,13 @@ Public Class ControlTests
         Dim icons As ListView = FruitList(View.List)
         ListViewOperation.FindInListView(icons, "RED")
         Assert.Equal(0, icons.SelectedItems.Count)
+
+        ' An item with fewer subitems than columns is passed over, and the search goes on to cherry.
+        Dim sparse As ListView = FruitList(View.Details)
+        sparse.Items(0).SubItems.RemoveAt(1)
+        For Each pass As Integer In {1, 2}
+            ListViewOperation.FindInListView(sparse, "RED")
+            Assert.Equal("cherry", sparse.SelectedItems(0).Text)
+        Next
     End Sub
 End Class
