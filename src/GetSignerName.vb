@@ -94,6 +94,7 @@ Public Class GetSignerName
             Dim hashCreated As Boolean = WinTrust.CryptCATAdminCalcHashFromFileHandle(fh, hashSize, hash, 0)
             ReDim hash(hashSize - 1)
             hashCreated = WinTrust.CryptCATAdminCalcHashFromFileHandle(fh, hashSize, hash, 0)
+            fs.Close()
 
             System.Console.WriteLine(hashCreated)
 
@@ -108,6 +109,8 @@ Public Class GetSignerName
 
 
             Dim strCatFilePath As String = ci.wszCatalogFile
+            WinTrust.CryptCATAdminReleaseCatalogContext(phCatAdmin, hCatInfo, 0)
+            WinTrust.CryptCATAdminReleaseContext(phCatAdmin, 0)
 
             System.Console.WriteLine(ci.wszCatalogFile)
 

@@ -104,7 +104,7 @@ Public Class KnownFolderIdentifier
     Public Shared ReadOnly AddNewPrograms As Guid = New Guid("{DE61D971-5EBC-4F02-A3A9-6C82895E5C04}")
     Public Shared ReadOnly Downloads As Guid = New Guid("{374DE290-123F-4565-9164-39C4925E467B}")
     Public Shared ReadOnly PublicDownloads As Guid = New Guid("{3D644C9B-1FB8-4F30-9B45-F670235F79C0}")
-    Public Shared ReadOnly SavedSearches As Guid = New Guid("{7D49D726-3C21-4F05-99AA-FDC2C9474656}")
+    Public Shared ReadOnly SavedSearches As Guid = New Guid("{7D1D3A04-DEBB-4115-95CF-2F29DA2920DA}")
     Public Shared ReadOnly QuickLaunch As Guid = New Guid("{52A4F021-7B75-48A9-9F6B-4B87A210BC8F}")
     ''' <summary>
     ''' Holds the same value as OfflineFilesFolder below. Guid comparison ignores hex case, so the

@@ -39,7 +39,7 @@ Public Class PinToTask
             Dim hShell32 As IntPtr = LoadLibrary("shell32.dll")
             ' LoadString returns 0 when the ID has no string in the module; Result is then left
             ' unchanged.
-            If LoadString(hShell32, CUInt(VerbID), sbVerb, sbVerb.Capacity + 1) = 0 Then Return False
+            If LoadString(hShell32, CUInt(VerbID), sbVerb, sbVerb.Capacity + 1) = 0 Then FreeLibrary(hShell32) : Return False
             FreeLibrary(hShell32)
             Result = sbVerb.ToString
             Return True

@@ -206,7 +206,7 @@ End Class
 ''' </summary>
 <Runtime.InteropServices.ComImportAttribute(), Runtime.InteropServices.GuidAttribute("45e2b4ae-b1c3-11d0-b92f-00a0c90312e1"), Runtime.InteropServices.InterfaceTypeAttribute(Runtime.InteropServices.ComInterfaceType.InterfaceIsIUnknown)> _
 Friend Interface IShellLinkDataList
-    <Runtime.InteropServices.PreserveSig()> Function AddDataBlock(ByRef pDataBlock As IntPtr) As Integer
+    <Runtime.InteropServices.PreserveSig()> Function AddDataBlock(ByVal pDataBlock As IntPtr) As Integer
     <Runtime.InteropServices.PreserveSig()> Function CopyDataBlock(ByVal dwSig As UInteger, ByRef ppDataBlock As IntPtr) As Integer
     <Runtime.InteropServices.PreserveSig()> Function RemoveDataBlock(ByVal dwSig As UInteger) As Integer
     Sub GetFlags(ByRef pdwFlags As UInteger)

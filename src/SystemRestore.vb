@@ -37,7 +37,7 @@ Public Class SystemRestore
             ManagementParameter("Drive") = DriveLetter
             Dim ManagementBaseObject As Management.ManagementBaseObject
             ManagementBaseObject = ManagmentClass.InvokeMethod(MethodName, ManagementParameter, Nothing)
-            Return True
+            Return CInt(ManagementBaseObject("ReturnValue")) = 0
         Catch ex As Exception
         End Try
         Return False

@@ -56,4 +56,19 @@ Friend NotInheritable Class WinTrust
         ByVal dwFlags As Integer) _
         As Boolean
     End Function
+
+    <DllImport("Wintrust.dll")> _
+    Public Shared Function CryptCATAdminReleaseCatalogContext( _
+        ByVal context As IntPtr, _
+        ByVal catalogContext As IntPtr, _
+        ByVal dwFlags As Integer) _
+        As Boolean
+    End Function
+
+    <DllImport("Wintrust.dll")> _
+    Public Shared Function CryptCATAdminReleaseContext( _
+        ByVal context As IntPtr, _
+        ByVal dwFlags As Integer) _
+        As Boolean
+    End Function
 End Class
