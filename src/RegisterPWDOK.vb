@@ -12,7 +12,7 @@ Public Class RegisterPWDOK
             ' shown in the form title. Every status except Expired then needs the password.
             If RegStatus = MyClsDetermineRegister.EnumRegisterStatus.Registered.ToString Then
             ElseIf RegStatus <> MyClsDetermineRegister.EnumRegisterStatus.Expired.ToString Then
-                FormName.Text = FormName.Text & My.Resources.Var_Done_ModuleVariable_20 & RegStatus & My.Resources.Var_Done_ModuleVariable_16
+                FormName.Text = FormName.Text & My.Resources.TitleStatusPrefix & RegStatus & My.Resources.TitleStatusSuffix
             Else
                 Return False
             End If

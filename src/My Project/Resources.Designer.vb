@@ -6,15 +6,15 @@ Namespace My.Resources
     Friend Module Resources
         Private ReadOnly ResourceManager As New Global.System.Resources.ResourceManager("W7MPCL.Resources", GetType(Resources).Assembly)
 
-        Friend ReadOnly Property Var_Done_ModuleVariable_20() As String
+        Friend ReadOnly Property TitleStatusPrefix() As String
             Get
-                Return ResourceManager.GetString("Var_Done_ModuleVariable_20")
+                Return ResourceManager.GetString("TitleStatusPrefix")
             End Get
         End Property
 
-        Friend ReadOnly Property Var_Done_ModuleVariable_16() As String
+        Friend ReadOnly Property TitleStatusSuffix() As String
             Get
-                Return ResourceManager.GetString("Var_Done_ModuleVariable_16")
+                Return ResourceManager.GetString("TitleStatusSuffix")
             End Get
         End Property
     End Module
