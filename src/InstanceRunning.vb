@@ -7,7 +7,7 @@ Public Class InstanceRunning
     Private Declare Function ShowWindowAsync Lib "user32" (ByVal hWnd As IntPtr, ByVal cmdShow As Integer) As Boolean
     Private Declare Function SetForegroundWindow Lib "user32" (ByVal hWnd As IntPtr) As Boolean
 
-    Private Const WS_SHOWNORMAL As Integer = 1
+    Private Const SW_SHOWNORMAL As Integer = 1
 
     Private Shared Function RunningInstance() As Process
         Dim currentProcess As Process
@@ -39,7 +39,7 @@ Public Class InstanceRunning
         Try
             ' Show-normal restores a minimized window before it is brought forward. With no main
             ' window the handle is zero and nothing visible happens.
-            ShowWindowAsync(instance.MainWindowHandle, WS_SHOWNORMAL)
+            ShowWindowAsync(instance.MainWindowHandle, SW_SHOWNORMAL)
             SetForegroundWindow(instance.MainWindowHandle)
         Catch ex As Exception
         End Try

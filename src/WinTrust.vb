@@ -30,8 +30,8 @@ Friend NotInheritable Class WinTrust
     <DllImport("Wintrust.dll")> _
     Public Shared Function CryptCATAdminCalcHashFromFileHandle( _
         ByVal fileHandle As IntPtr, _
-        ByRef hash As Integer, _
-        ByVal hashSize() As Byte, _
+        ByRef hashSize As Integer, _
+        ByVal hash() As Byte, _
         ByVal dwFlags As Integer) _
         As Boolean
     End Function
