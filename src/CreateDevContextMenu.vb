@@ -10,8 +10,8 @@ Public Class CreateDevContextMenu
     Private ListViewControl As ListView
     Private DevBarControl As Bar
     Private DevItemPanel As ItemPanel
-    Private ExcludedButtonItemNames As ButtonItem()
-    Private IncludedButtonItemNames As ButtonItem()
+    Private ExcludedItems As ButtonItem()
+    Private IncludedItems As ButtonItem()
     Private objContextMenuBar As New ContextMenuBar()
     Private objCMButtonItem As New ButtonItem()
     ''' <summary>
@@ -21,8 +21,8 @@ Public Class CreateDevContextMenu
     Public Sub New(ByVal AdvTreeName As AdvTree, ByVal BarName As Bar, Optional ByVal ExcludedButtonItems As ButtonItem() = Nothing, Optional ByVal IncludedButtonItems As ButtonItem() = Nothing)
         AdvTreeControl = AdvTreeName
         DevBarControl = BarName
-        ExcludedButtonItemNames = ExcludedButtonItems
-        IncludedButtonItemNames = IncludedButtonItems
+        ExcludedItems = ExcludedButtonItems
+        IncludedItems = IncludedButtonItems
         'The following lines will add a shortcut button to the ContextMenuBar.
         objContextMenuBar.Style = eDotNetBarStyle.StyleManagerControlled
         objContextMenuBar.Items.Add(objCMButtonItem)
@@ -33,8 +33,8 @@ Public Class CreateDevContextMenu
     Public Sub New(ByVal ListViewName As ListView, ByVal BarName As Bar, Optional ByVal ExcludedButtonItems As ButtonItem() = Nothing, Optional ByVal IncludedButtonItems As ButtonItem() = Nothing)
         ListViewControl = ListViewName
         DevBarControl = BarName
-        ExcludedButtonItemNames = ExcludedButtonItems
-        IncludedButtonItemNames = IncludedButtonItems
+        ExcludedItems = ExcludedButtonItems
+        IncludedItems = IncludedButtonItems
         'The following lines will add a shortcut button to the ContextMenuBar.
         objContextMenuBar.Style = eDotNetBarStyle.StyleManagerControlled
         objContextMenuBar.Items.Add(objCMButtonItem)
@@ -46,8 +46,8 @@ Public Class CreateDevContextMenu
     Public Sub New(ByVal AdvTreeName As AdvTree, ByVal ItemPanelName As ItemPanel, Optional ByVal ExcludedButtonItems As ButtonItem() = Nothing, Optional ByVal IncludedButtonItems As ButtonItem() = Nothing)
         AdvTreeControl = AdvTreeName
         DevItemPanel = ItemPanelName
-        ExcludedButtonItemNames = ExcludedButtonItems
-        IncludedButtonItemNames = IncludedButtonItems
+        ExcludedItems = ExcludedButtonItems
+        IncludedItems = IncludedButtonItems
         'The following lines will add a shortcut button to the ContextMenuBar.
         objContextMenuBar.Style = eDotNetBarStyle.StyleManagerControlled
         objContextMenuBar.Items.Add(objCMButtonItem)
@@ -84,9 +84,9 @@ Public Class CreateDevContextMenu
                             ' given and does not hold it, or when the include list holds it. An
                             ' include list therefore overrides the exclude list, and an include
                             ' list alone keeps only its own buttons.
-                            If (ExcludedButtonItemNames Is Nothing AndAlso IncludedButtonItemNames Is Nothing) Then
-                            ElseIf (Not (ExcludedButtonItemNames Is Nothing) AndAlso Not ExcludedButtonItemNames.Contains(itmButtonItem)) Then
-                            ElseIf (IncludedButtonItemNames Is Nothing OrElse Not IncludedButtonItemNames.Contains(itmButtonItem)) Then
+                            If (ExcludedItems Is Nothing AndAlso IncludedItems Is Nothing) Then
+                            ElseIf (Not (ExcludedItems Is Nothing) AndAlso Not ExcludedItems.Contains(itmButtonItem)) Then
+                            ElseIf (IncludedItems Is Nothing OrElse Not IncludedItems.Contains(itmButtonItem)) Then
                                 Continue For
                             End If
                             ' Checked on the toolbar button at click time, so the menu follows the
@@ -118,9 +118,9 @@ Public Class CreateDevContextMenu
                     For Each item As Object In DevBarControl.Items
                         If (TypeOf item Is ButtonItem) Then
                             Dim itmButtonItem As ButtonItem = item
-                            If (ExcludedButtonItemNames Is Nothing AndAlso IncludedButtonItemNames Is Nothing) Then
-                            ElseIf (Not (ExcludedButtonItemNames Is Nothing) AndAlso Not ExcludedButtonItemNames.Contains(itmButtonItem)) Then
-                            ElseIf (IncludedButtonItemNames Is Nothing OrElse Not IncludedButtonItemNames.Contains(itmButtonItem)) Then
+                            If (ExcludedItems Is Nothing AndAlso IncludedItems Is Nothing) Then
+                            ElseIf (Not (ExcludedItems Is Nothing) AndAlso Not ExcludedItems.Contains(itmButtonItem)) Then
+                            ElseIf (IncludedItems Is Nothing OrElse Not IncludedItems.Contains(itmButtonItem)) Then
                                 Continue For
                             End If
                             If (itmButtonItem.Enabled AndAlso itmButtonItem.Visible) Then
@@ -148,9 +148,9 @@ Public Class CreateDevContextMenu
                     For Each item As Object In DevItemPanel.Items
                         If (TypeOf item Is ButtonItem) Then
                             Dim itmButtonItem As ButtonItem = item
-                            If (ExcludedButtonItemNames Is Nothing AndAlso IncludedButtonItemNames Is Nothing) Then
-                            ElseIf (Not (ExcludedButtonItemNames Is Nothing) AndAlso Not ExcludedButtonItemNames.Contains(itmButtonItem)) Then
-                            ElseIf (IncludedButtonItemNames Is Nothing OrElse Not IncludedButtonItemNames.Contains(itmButtonItem)) Then
+                            If (ExcludedItems Is Nothing AndAlso IncludedItems Is Nothing) Then
+                            ElseIf (Not (ExcludedItems Is Nothing) AndAlso Not ExcludedItems.Contains(itmButtonItem)) Then
+                            ElseIf (IncludedItems Is Nothing OrElse Not IncludedItems.Contains(itmButtonItem)) Then
                                 Continue For
                             End If
                             If (itmButtonItem.Enabled AndAlso itmButtonItem.Visible) Then

@@ -119,8 +119,8 @@ Public Class GetSignerName
             If System.IO.File.Exists(strCatFilePath) Then
 
                 Dim catCert As X509Certificate = X509Certificate.CreateFromSignedFile(ci.wszCatalogFile)
-                Dim caRCert As X509Certificate2 = New System.Security.Cryptography.X509Certificates.X509Certificate2(catCert)
-                Dim subject As String = caRCert.Subject
+                Dim catalogCertificate As X509Certificate2 = New System.Security.Cryptography.X509Certificates.X509Certificate2(catCert)
+                Dim subject As String = catalogCertificate.Subject
                 Dim array As String() = subject.Split(New Char() {","c})
 
                 Dim sDictionary As New Dictionary(Of String, String)

@@ -24,7 +24,7 @@ Public Class SystemRestore
             Dim ManagementScope As New System.Management.ManagementScope("root\default")
             Dim ManagementPath As New System.Management.ManagementPath("SystemRestore")
             Dim ManagementOption As New System.Management.ObjectGetOptions
-            Dim ManagmentClass As New System.Management.ManagementClass(ManagementScope, ManagementPath, ManagementOption)
+            Dim ManagementClass As New System.Management.ManagementClass(ManagementScope, ManagementPath, ManagementOption)
             Dim MethodName As String
             If Enable Then
                 MethodName = "Enable"
@@ -33,10 +33,10 @@ Public Class SystemRestore
             End If
             Dim ManagementParameter As Management.ManagementBaseObject
             ' Builds the Enable or Disable argument set for the SystemRestore class.
-            ManagementParameter = ManagmentClass.GetMethodParameters(MethodName)
+            ManagementParameter = ManagementClass.GetMethodParameters(MethodName)
             ManagementParameter("Drive") = DriveLetter
             Dim ManagementBaseObject As Management.ManagementBaseObject
-            ManagementBaseObject = ManagmentClass.InvokeMethod(MethodName, ManagementParameter, Nothing)
+            ManagementBaseObject = ManagementClass.InvokeMethod(MethodName, ManagementParameter, Nothing)
             Return CInt(ManagementBaseObject("ReturnValue")) = 0
         Catch ex As Exception
         End Try
