@@ -51,16 +51,9 @@ Public Class EmptyRecycle
     ''' </summary>
     Public Shared Sub CleanRecyle()
         Try
-
-            Dim lngValue As Integer
-            Dim strFileName As String
-            ' Nothing gives 0 for the Integer and a null String. That means no owner window and no
-            ' root path, so the bins on all drives are emptied.
-            lngValue = Nothing
-            strFileName = Nothing
-            ' The returned HRESULT is discarded, so the caller cannot tell whether the bin was
-            ' emptied.
-            SHEmptyRecycleBin(lngValue, strFileName, SHERB_NOCONFIRMATION)
+            ' No owner window and no root path, so the bins on all drives are emptied. The returned
+            ' HRESULT is discarded, so the caller cannot tell whether the bin was emptied.
+            SHEmptyRecycleBin(0, Nothing, SHERB_NOCONFIRMATION)
 
         Catch
         End Try

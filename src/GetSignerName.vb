@@ -98,7 +98,7 @@ Public Class GetSignerName
 
             System.Console.WriteLine(hashCreated)
 
-            Dim hCatInfo As IntPtr = WinTrust.CryptCATAdminEnumCatalogFromHash(phCatAdmin, hash, hashSize, 0, CType(IntPtr.Zero, IntPtr))
+            Dim hCatInfo As IntPtr = WinTrust.CryptCATAdminEnumCatalogFromHash(phCatAdmin, hash, hashSize, 0, IntPtr.Zero)
 
             System.Console.WriteLine(hCatInfo)
 
@@ -136,12 +136,9 @@ Public Class GetSignerName
                     End If
                 Next
 
-                Dim Cname As String = ""
-
                 If sDictionary.ContainsKey("CN") Then
-                    Cname = sDictionary("CN")
+                    companyName = sDictionary("CN")
                 End If
-                companyName = Cname
 
             End If
         Catch ex As Exception

@@ -5,7 +5,6 @@ Public Class ListViewOperation
 
                 ' Empty text leaves the current selection untouched.
                 If FoundText <> "" Then
-                    #Disable Warning BC42105, BC42106, BC42353
                     Dim i As ListViewItem
                     For Each i In .SelectedItems
                         i.Selected = False

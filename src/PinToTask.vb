@@ -126,7 +126,7 @@ Public Class PinToTask
         Try
             ' Per-user folder holding the shortcuts of taskbar-pinned items. If it does not exist,
             ' GetFiles throws and the method returns False.
-            Dim dir = System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData).ToString + "\Microsoft\Internet Explorer\Quick Launch\User Pinned\TaskBar"
+            Dim dir = System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) + "\Microsoft\Internet Explorer\Quick Launch\User Pinned\TaskBar"
 
             Dim Lnks = System.IO.Directory.GetFiles(dir, "*.lnk")
             Dim strLnkName, strLnkTarget, strLnkArguments As String
@@ -165,7 +165,7 @@ Public Class PinToTask
             Dim strLnkArguments = lnkinfo.Argument
 
 
-            Dim dir = System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData).ToString + "\Microsoft\Internet Explorer\Quick Launch\User Pinned\TaskBar"
+            Dim dir = System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) + "\Microsoft\Internet Explorer\Quick Launch\User Pinned\TaskBar"
 
             Dim Lnks = System.IO.Directory.GetFiles(dir, "*.lnk")
             Dim strLnkName As String
@@ -251,8 +251,7 @@ Public Class GetResourceStringFromFile
             ' An empty value or a plain name without a leading "@" gives "", so only resource
             ' references produce a localized name.
             If strLocalizedResourceName <> "" AndAlso strLocalizedResourceName.StartsWith("@") Then
-                Dim FolderName = GetResourceFromIndirectString(strLocalizedResourceName)
-                Return FolderName
+                Return GetResourceFromIndirectString(strLocalizedResourceName)
             End If
         Catch ex As Exception
         End Try
