@@ -18,8 +18,8 @@ Public Class EmptyRecycle
     '
     '       Required Parameters:
     '
-    '       hWnd                Window Handle. This list view is not modal, so you can pass 0. If
-    '                               the list view is modal, or if you want the dialog resized to 
+    '       hWnd                Window Handle. This form is not modal, so you can pass 0. If
+    '                               the form is modal, or if you want the dialog resized to 
     '                               fit on top of the specific window, you can put that window's 
     '                               .hWnd value here.
     '
