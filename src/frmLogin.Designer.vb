@@ -44,7 +44,7 @@ Partial Class frmLogin
         '
         Me.lblProduct.BackColor = System.Drawing.Color.Transparent
         Me.lblProduct.Dock = System.Windows.Forms.DockStyle.Left
-        Me.lblProduct.Font = New System.Drawing.Font(My.Resources.WordResources.font2, 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Pixel, CType(134, Byte))
+        Me.lblProduct.Font = New System.Drawing.Font(My.Resources.WordResources.FontName, 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Pixel, CType(134, Byte))
         Me.lblProduct.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.lblProduct.Image = CType(resources.GetObject("lblProduct.Image"), System.Drawing.Image)
         Me.lblProduct.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -139,7 +139,7 @@ Partial Class frmLogin
         Me.CancelButton = Me.btnExit
         Me.ClientSize = New System.Drawing.Size(301, 161)
         Me.Controls.Add(Me.PanelEx2)
-        Me.Font = New System.Drawing.Font(My.Resources.WordResources.font2, 9.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.Font = New System.Drawing.Font(My.Resources.WordResources.FontName, 9.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False

@@ -17,9 +17,9 @@ Namespace My.Resources
             End Get
         End Property
 
-        Friend Shared ReadOnly Property font2() As String
+        Friend Shared ReadOnly Property FontName() As String
             Get
-                Return ResourceManager.GetString("font2")
+                Return ResourceManager.GetString("FontName")
             End Get
         End Property
 
