@@ -83,21 +83,18 @@ Public Class GateTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub WrongPasswordThreeTimesRefusesAfterThreeErrors()
+    ''' <summary>
+    ''' A wrong password refuses after its third error message; Exit refuses with none, even with
+    ''' the right password typed.
+    ''' </summary>
+    <Theory>
+    <InlineData("guess", "btnOK", 3)>
+    <InlineData("secret", "btnExit", 0)>
+    Public Sub WrongPasswordThreeTimesOrExitRefuses(ByVal password As String, ByVal buttonName As String, ByVal errors As Integer)
         SetState(0, "secret")
-        Using answerer As New DialogAnswerer(Sub(login) TypeAndClick(login, "guess", "btnOK")), caller As New Form
+        Using answerer As New DialogAnswerer(Sub(login) TypeAndClick(login, password, buttonName)), caller As New Form
             Assert.False(RegisterPWDOK.RegisteredAndPasswordOK(caller))
-            Assert.Equal(3, answerer.ErrorsShown)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub ExitRefuses()
-        SetState(0, "secret")
-        Using answerer As New DialogAnswerer(Sub(login) TypeAndClick(login, "secret", "btnExit")), caller As New Form
-            Assert.False(RegisterPWDOK.RegisteredAndPasswordOK(caller))
-            Assert.Equal(0, answerer.ErrorsShown)
+            Assert.Equal(errors, answerer.ErrorsShown)
         End Using
     End Sub
 
